@@ -628,7 +628,6 @@ Partial Class Form1
         Me.HScrollBar6.Maximum = 50000000
         Me.HScrollBar6.Minimum = 50000
         Me.HScrollBar6.Name = "HScrollBar6"
-        Me.HScrollBar6.ScaleScrollBarForDpiChange = False
         Me.HScrollBar6.Size = New System.Drawing.Size(234, 20)
         Me.HScrollBar6.SmallChange = 1000
         Me.HScrollBar6.TabIndex = 24
