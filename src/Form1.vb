@@ -1386,6 +1386,7 @@ Public Class Form1
         Spawner()
         Apply_Forces()
         Draw_particles()
+        If CheckBox7.Checked = True Then DrawGrav()
         If CheckBox8.Checked = True Then Move_emits()
 
         cam.Z = TrackBar7.Value

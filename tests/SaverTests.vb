@@ -71,4 +71,11 @@ Public Class SaverTests
         Assert.True(Saver.Pixels(shot, Function(c) c.G > 60) > 100)
         Assert.Equal(0, Saver.Pixels(shot, Function(c) c.R > 40 OrElse c.B > 40))
     End Sub
+
+    <Fact>
+    Sub DrawPoints_ShowsTheGravityPoints()
+        Dim shot As Bitmap = New Saver().PlayOwnPreset(drawPoints:=True)
+        ' Gravity points are white dots among the green particles.
+        Assert.True(Saver.Pixels(shot, Function(c) c.R > 200 AndAlso c.G > 200 AndAlso c.B > 200) > 0)
+    End Sub
 End Class
