@@ -136,10 +136,10 @@ Public Class Form1
         Pr_a2 = PR_angle
 
         Me.Show()
-        Starter() ' Starts the program running.
         ' reads advances preset_swap before loading, so in sequential mode the first preset shown
         ' is the one after the saved index.
         reads()
+        Starter() ' Starts the program running.
 
         ' A saved font under 24 points is replaced by a 72-point default.
         If Form1.tb.Font.Size < 24 Then tb.Font = New System.Drawing.Font(Drawing.FontFamily.GenericSansSerif, 72, FontStyle.Regular)
@@ -480,9 +480,8 @@ Public Class Form1
         Next
     End Sub
     Sub Spawner()
-        Parallel.For(0, HScrollBar1.Value, Sub(xx)
+        Parallel.For(0, HScrollBar1.Value + 1, Sub(xx)
                                                Dim alive As Integer = 0
-                                               Rng = New Random
                                                ' This guard keeps the first stride's highest slot,
                                                ' SpawnCount + Floor(Spawn_Rate), inside the
                                                ' particle array.
@@ -511,24 +510,28 @@ Public Class Form1
     Sub P_startlocation(emitindx As Integer, particleindx As Integer)
         Emit(emitindx).particles(particleindx).Location = Emit(emitindx).Location
         Emit(emitindx).particles(particleindx).Age = 0
-        Emit(emitindx).particles(particleindx).Size = Rng.Next(1, 150)
-        ' make velocity point to origin emitter type/random sprayPattern
-        Select Case Emit(emitindx).Type
-            ' Type 0, when nothing is selected, matches no case and keeps whatever velocity the
-            ' slot held.
-            Case 1
-                RandValue_Sphere1(Emit(emitindx).particles(particleindx).Velocity, Emit(emitindx).Size >> 1)
-            Case 2
-                ' RandValue_Box adds to the current velocity, so a recycled particle of this type
-                ' keeps its previous velocity plus the random offset.
-                RandValue_Box(Emit(emitindx).particles(particleindx).Velocity, Rng.Next(50, 50 + Emit(emitindx).Size))
-            Case 4
-                RandValue_Sphere2(Emit(emitindx).particles(particleindx).Velocity, Rng.Next(9, 9 + Emit(emitindx).Size))
-            Case 3
-                RandValue_Box(Emit(emitindx).particles(particleindx).Velocity, 1)
-            Case 5
-                Emit(emitindx).particles(particleindx).Velocity = Emit(emitindx).Velocity
-        End Select
+        ' Callers run inside Parallel.For loops and Random is not thread-safe, so one thread at a
+        ' time draws from Rng.
+        SyncLock Rng
+            Emit(emitindx).particles(particleindx).Size = Rng.Next(1, 150)
+            ' make velocity point to origin emitter type/random sprayPattern
+            Select Case Emit(emitindx).Type
+                ' Type 0, when nothing is selected, matches no case and keeps whatever velocity the
+                ' slot held.
+                Case 1
+                    RandValue_Sphere1(Emit(emitindx).particles(particleindx).Velocity, Emit(emitindx).Size >> 1)
+                Case 2
+                    ' RandValue_Box adds to the current velocity, so a recycled particle of this type
+                    ' keeps its previous velocity plus the random offset.
+                    RandValue_Box(Emit(emitindx).particles(particleindx).Velocity, Rng.Next(50, 50 + Emit(emitindx).Size))
+                Case 4
+                    RandValue_Sphere2(Emit(emitindx).particles(particleindx).Velocity, Rng.Next(9, 9 + Emit(emitindx).Size))
+                Case 3
+                    RandValue_Box(Emit(emitindx).particles(particleindx).Velocity, 1)
+                Case 5
+                    Emit(emitindx).particles(particleindx).Velocity = Emit(emitindx).Velocity
+            End Select
+        End SyncLock
         ' The particle starts one full velocity step from the emitter, then moves at 1% of it. A
         ' 500-unit spray starts 500 units out and moves 5 per tick.
         Emit(emitindx).particles(particleindx).Location += Emit(emitindx).particles(particleindx).Velocity
@@ -542,7 +545,7 @@ Public Class Form1
         Dim maxdist As Integer = 90000000
         Dim minSdist As Integer = 550
         Pcount = 0
-        Parallel.For(0, HScrollBar1.Value, Sub(xx)
+        Parallel.For(0, HScrollBar1.Value + 1, Sub(xx)
                                                If Emit(xx).Emit = True Then
                                                    For P As Integer = 0 To Emit(xx).SpawnCount - 1
                                                        If Emit(xx).particles(P).TurnedOn = True Then
@@ -981,7 +984,7 @@ Public Class Form1
             ' Each lit pixel is blended toward &H1000000, whose RGB bits are zero, keeping
             ' TrackBar4.Value/256 of its colour per frame. At 200 a pixel keeps about 78% per
             ' frame, about 8.5% after ten frames. Pixels already at zero are skipped.
-            Parallel.For(0, BigArray.Length - 1, Sub(col)
+            Parallel.For(0, BigArray.Length, Sub(col)
                                                      If BigArray(col) > 0 Then
                                                          Pixel(&H1000000, col)
                                                      End If
@@ -1026,7 +1029,7 @@ Public Class Form1
                     Exit Do
                 End If
             End If
-        Loop Until x0 >= x1 AndAlso y0 >= y1
+        Loop Until x0 = x1 AndAlso y0 = y1
     End Sub
 
     Private Sub DrawLine3d(StartP As Numerics.Vector3, EndP As Numerics.Vector3, col As Integer)
@@ -1464,12 +1467,13 @@ Public Class Form1
                 If ksc = primary Then Continue For
                 ' Each tick replaces the label with a fresh copy of tb's font, colour and
                 ' position.
+                If display(ksc).Controls.Count > 0 Then display(ksc).Controls(0).Dispose()
                 display(ksc).Controls.Clear()
                 Dim clonedl As New Label
                 clonedl.AutoSize = True
                 clonedl.Font = Form1.tb.Font
                 If tictoc = False Then
-                    clonedl.Text = TimeOfDay.ToLocalTime()
+                    clonedl.Text = TimeOfDay
                 Else
                     Dim ja = Today.ToString(System.Globalization.CultureInfo.CurrentUICulture)
                     ' The date text is cut after its first space; a string without a space leaves

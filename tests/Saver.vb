@@ -1,18 +1,21 @@
 ''' <summary>
 ''' Runs the built PMachine.exe as a child process, as a user starts it, under the test's X
-''' display, with MONO_IOMAP=all and ApplicationData in a temporary folder of its own.
+''' display or a two-screen one of its own, with MONO_IOMAP=all and ApplicationData in a
+''' temporary folder of its own.
 ''' </summary>
 Friend Class Saver
     Public ReadOnly ConfigHome As String = Path.Combine(Path.GetTempPath(), "pmachine-" & Path.GetRandomFileName())
     Public ReadOnly PresetsFolder As String = Path.Combine(ConfigHome, "P machine", "presets")
     Public ReadOnly SettingsFile As String = Path.Combine(ConfigHome, "P machine", "settings.set")
     Public Program As Process
+    Public Display As String = Environment.GetEnvironmentVariable("DISPLAY")
 
     Public Sub Start(argument As String)
         Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "PMachine.exe")
         Dim info As New ProcessStartInfo("mono", """" & exe & """ " & argument) With {.UseShellExecute = False}
         info.EnvironmentVariables("MONO_IOMAP") = "all"
         info.EnvironmentVariables("XDG_CONFIG_HOME") = ConfigHome
+        info.EnvironmentVariables("DISPLAY") = Display
         Program = Process.Start(info)
     End Sub
 
@@ -21,7 +24,7 @@ Friend Class Saver
     ''' </summary>
     Public Sub WaitForScene()
         Dim giveUp As Date = Date.Now.AddSeconds(60)
-        Do Until Xdotool("search --onlyvisible --name ^Form1$") = 0
+        Do Until Xdotool("search --onlyvisible --name ^Form1$") <> ""
             Assert.False(Program.HasExited, "the program ended before it showed its scene")
             Assert.True(Date.Now < giveUp, "no scene after 60 s")
             Threading.Thread.Sleep(250)
@@ -39,6 +42,19 @@ Friend Class Saver
         Next
         Program.Kill()
         Throw New Xunit.Sdk.XunitException("the program did not end on a key")
+    End Function
+
+    ''' <summary>
+    ''' Starts an X server of its own whose Xinerama shows two screens, and points the saver at it.
+    ''' </summary>
+    Public Function StartTwoScreenDisplay() As Process
+        Dim server As Process = Process.Start(New ProcessStartInfo("Xvfb", "-displayfd 1 +xinerama -screen 0 1280x800x24 -screen 1 1024x768x24") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Display = ":" & server.StandardOutput.ReadLine()
+        Return server
+    End Function
+
+    Public Function WindowCount() As Integer
+        Return Xdotool("search --name " & Chr(34) & Chr(34)).Split({vbLf}, StringSplitOptions.RemoveEmptyEntries).Length
     End Function
 
     ''' <summary>
@@ -97,10 +113,15 @@ Friend Class Saver
         Return count
     End Function
 
-    Private Shared Function Xdotool(arguments As String) As Integer
-        Dim tool As Process = Process.Start(New ProcessStartInfo("xdotool", arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        tool.StandardOutput.ReadToEnd()
+    ''' <summary>
+    ''' Runs xdotool on the saver's display and returns what it prints.
+    ''' </summary>
+    Private Function Xdotool(arguments As String) As String
+        Dim info As New ProcessStartInfo("xdotool", arguments) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        info.EnvironmentVariables("DISPLAY") = Display
+        Dim tool As Process = Process.Start(info)
+        Dim output As String = tool.StandardOutput.ReadToEnd()
         tool.WaitForExit()
-        Return tool.ExitCode
+        Return output
     End Function
 End Class

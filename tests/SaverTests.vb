@@ -58,6 +58,49 @@ Public Class SaverTests
     End Sub
 
     <Fact>
+    Sub SecondScreen_ClockLabelsDoNotPileUp()
+        Dim saver As New Saver
+        Using server As Process = saver.StartTwoScreenDisplay()
+            Try
+                saver.Start("/s")
+                saver.WaitForScene()
+                Dim windows As Integer = saver.WindowCount()
+                Threading.Thread.Sleep(5000)
+                ' The clock's label is replaced every half second; each old one goes with its
+                ' window.
+                Assert.InRange(saver.WindowCount(), 1, windows + 2)
+                Assert.Equal(0, saver.EndWithKey())
+            Finally
+                server.Kill()
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
+    Sub Particles_TheLastEmitterSpawnsAndFeelsTheForces()
+        Dim form As New P_Machine.Form1
+        form.Starter()
+        form.Spawner()
+        form.Apply_Forces()
+        ' Emitters 0 to HScrollBar1.Value are built, and the loops reach the last one too.
+        Dim last As P_Machine.Emitter = CType(Field("Emit").GetValue(form), P_Machine.Emitter())(form.HScrollBar1.Value)
+        Assert.True(last.SpawnCount > 0)
+        Assert.NotEqual(Numerics.Vector3.Zero, last.particles(0).Accelerate)
+    End Sub
+
+    <Fact>
+    Sub DrawLine_ReachesItsEndUpAndLeft()
+        Dim form As New P_Machine.Form1
+        Dim pixels(99) As Integer
+        Field("swidth").SetValue(form, 10)
+        Field("size_array").SetValue(form, 100)
+        Field("BigArray").SetValue(form, pixels)
+        form.DrawLine(New Numerics.Vector3(8, 8, 10), New Numerics.Vector3(2, 2, 10), &HFFFFFF)
+        ' The diagonal from (8, 8) to (2, 2) lights every pixel after its start.
+        Assert.Equal({7, 6, 5, 4, 3, 2}, Enumerable.Range(0, 10).Where(Function(i) pixels(i * 11) <> 0).Reverse())
+    End Sub
+
+    <Fact>
     Sub Start_RewritesBundledPresetsAndPlaysTheUsersOwnInTurn()
         Dim saver As New Saver
         Dim shot As Bitmap = saver.PlayOwnPreset(drawPoints:=False)
@@ -78,4 +121,8 @@ Public Class SaverTests
         ' Gravity points are white dots among the green particles.
         Assert.True(Saver.Pixels(shot, Function(c) c.R > 200 AndAlso c.G > 200 AndAlso c.B > 200) > 0)
     End Sub
+
+    Private Shared Function Field(name As String) As Reflection.FieldInfo
+        Return GetType(P_Machine.Form1).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+    End Function
 End Class
