@@ -51,7 +51,7 @@ Public Class Form1
     ''' Frame budget in milliseconds, set by Timer3_Tick; 999 until then, so nothing is trimmed
     ''' before its first tick.
     ''' </summary>
-    Dim fps As Double = 999 'Tick rate AKA animation speed of the forces but not necesarily screen damage speed
+    Dim Framebudget As Double = 999 'Tick rate AKA animation speed of the forces but not necesarily screen damage speed
     Dim Frametime As Double         ' measures how long 1 frame step takes in milliseconds - this will vary depending on the display's current 3d scene
     ''' <summary>
     ''' Sized once from the monitors present at start.
@@ -1399,7 +1399,7 @@ Public Class Form1
         Frametime = TimeStuff.Elapsed.TotalMilliseconds
         ' A frame over budget cuts every emitter's limit by 50, not below 500. SpawnCount is
         ' clamped so loops over live particles stay within the new limit; arrays keep their size.
-        If Frametime > fps Then
+        If Frametime > Framebudget Then
             For gf = 0 To Emit.Length - 1
                 If Emit(gf).Max_Particles > 500 Then Emit(gf).Max_Particles -= 50
                 If Emit(gf).SpawnCount > Emit(gf).Max_Particles Then Emit(gf).SpawnCount = Emit(gf).Max_Particles
@@ -1506,14 +1506,14 @@ Public Class Form1
         If Fps3612 = 3 Then
             ' Budgets match the Starter intervals and are compared with the measured frame time in
             ' Timer1_Tick.
-            fps = 33.33
+            Framebudget = 33.33
         ElseIf Fps3612 = 2 Then
-            fps = 16.665
+            Framebudget = 16.665
         Else
-            fps = 8.32
+            Framebudget = 8.32
         End If
         If Form2.Visible = True Then
-            Form2.Text = "Draw speed " & (1000 / Frametime).ToString("n3") & " fps" & "   Tick rate " & (1000 / fps).ToString("n3") & " fps"
+            Form2.Text = "Draw speed " & (1000 / Frametime).ToString("n3") & " fps" & "   Tick rate " & (1000 / Framebudget).ToString("n3") & " fps"
         End If
         ' In config mode the settings form is forced visible and on top every tick.
         If configmode Then
