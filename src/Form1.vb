@@ -151,46 +151,26 @@ Public Class Form1
         mouseP = Cursor.Position
     End Sub
     Private Sub Filez()  'method fills the LOCALAPPLIC\P machine\presets with default data files
-        Dim newp As String = My.Resources.Alpha
-        File.WriteAllText(PresetsFolder + "\Alpha.ibc", newp)
-        newp = My.Resources.arrow_swarm
-        File.WriteAllText(PresetsFolder + "\arrow_swarm.ibc", newp)
-        newp = My.Resources.Balls
-        File.WriteAllText(PresetsFolder + "\Balls.ibc", newp)
-        newp = My.Resources.Blue_String
-        File.WriteAllText(PresetsFolder + "\Blue_String.ibc", newp)
-        newp = My.Resources.darts
-        File.WriteAllText(PresetsFolder + "\darts.ibc", newp)
-        newp = My.Resources.few
-        File.WriteAllText(PresetsFolder + "\few.ibc", newp)
-        newp = My.Resources.Glow
-        File.WriteAllText(PresetsFolder + "\Glow.ibc", newp)
-        newp = My.Resources.many_arrows
-        File.WriteAllText(PresetsFolder + "\many_arrows.ibc", newp)
-        newp = My.Resources.screensaver
-        File.WriteAllText(PresetsFolder + "\screensaver.ibc", newp)
-        newp = My.Resources.stripe
-        File.WriteAllText(PresetsFolder + "\stripe.ibc", newp)
-        newp = My.Resources.tango
-        File.WriteAllText(PresetsFolder + "\tango.ibc", newp)
-        newp = My.Resources.tracer
-        File.WriteAllText(PresetsFolder + "\tracer.ibc", newp)
-        newp = My.Resources.twotone
-        File.WriteAllText(PresetsFolder + "\twotone.ibc", newp)
-        newp = My.Resources.unsquared
-        File.WriteAllText(PresetsFolder + "\unsquared.ibc", newp)
-        newp = My.Resources.Xswarm
-        File.WriteAllText(PresetsFolder + "\Xswarm.ibc", newp)
-        newp = My.Resources._3d_Zoom
-        File.WriteAllText(PresetsFolder + "\3d_Zoom.ibc", newp)
-        newp = My.Resources.arrows
-        File.WriteAllText(PresetsFolder + "\arrows.ibc", newp)
-        newp = My.Resources.knot
-        File.WriteAllText(PresetsFolder + "\knot.ibc", newp)
-        newp = My.Resources.aurora
-        File.WriteAllText(PresetsFolder + "\aurora.ibc", newp)
-        newp = My.Resources.ghost
-        File.WriteAllText(PresetsFolder + "\ghost.ibc", newp)
+        File.WriteAllText(PresetsFolder + "\Alpha.ibc", My.Resources.Alpha)
+        File.WriteAllText(PresetsFolder + "\arrow_swarm.ibc", My.Resources.arrow_swarm)
+        File.WriteAllText(PresetsFolder + "\Balls.ibc", My.Resources.Balls)
+        File.WriteAllText(PresetsFolder + "\Blue_String.ibc", My.Resources.Blue_String)
+        File.WriteAllText(PresetsFolder + "\darts.ibc", My.Resources.darts)
+        File.WriteAllText(PresetsFolder + "\few.ibc", My.Resources.few)
+        File.WriteAllText(PresetsFolder + "\Glow.ibc", My.Resources.Glow)
+        File.WriteAllText(PresetsFolder + "\many_arrows.ibc", My.Resources.many_arrows)
+        File.WriteAllText(PresetsFolder + "\screensaver.ibc", My.Resources.screensaver)
+        File.WriteAllText(PresetsFolder + "\stripe.ibc", My.Resources.stripe)
+        File.WriteAllText(PresetsFolder + "\tango.ibc", My.Resources.tango)
+        File.WriteAllText(PresetsFolder + "\tracer.ibc", My.Resources.tracer)
+        File.WriteAllText(PresetsFolder + "\twotone.ibc", My.Resources.twotone)
+        File.WriteAllText(PresetsFolder + "\unsquared.ibc", My.Resources.unsquared)
+        File.WriteAllText(PresetsFolder + "\Xswarm.ibc", My.Resources.Xswarm)
+        File.WriteAllText(PresetsFolder + "\3d_Zoom.ibc", My.Resources._3d_Zoom)
+        File.WriteAllText(PresetsFolder + "\arrows.ibc", My.Resources.arrows)
+        File.WriteAllText(PresetsFolder + "\knot.ibc", My.Resources.knot)
+        File.WriteAllText(PresetsFolder + "\aurora.ibc", My.Resources.aurora)
+        File.WriteAllText(PresetsFolder + "\ghost.ibc", My.Resources.ghost)
     End Sub
 
     Private Sub Load_settings()
@@ -580,7 +560,6 @@ Public Class Form1
     '''' Gravitational attraction of primary points to the centre of the scene. NOT EMIT POINTS
     '''' </summary>
     Sub GtoG()   'Attraction + wind + drag forces For gravity points
-        Dim draggy As Double = HScrollBar4.Value / 1000
         ' mind and maxd are squared distances too, about 3.2 and 1,000 units.
         Dim mind As Double = 10 ' prevents the line of 0 + wind attraction that otherwise happens right at the heart of the attractor (!!Wind appears to be backwards)
         Dim maxd As Double = 1000000 ' Try to stabilize the animation by distancing the centre of the scene very strongly
@@ -697,8 +676,8 @@ Public Class Form1
         ' every block index in range.
         If xpos + radius >= swidth Or xpos - radius <= 0 Then Exit Sub
         If ypos + radius >= sheight Or ypos - radius <= 0 Then Exit Sub
-        Dim block, i As Integer
-        Dim bx, by As Integer
+        Dim block As Integer
+        Dim bx As Integer
         ' Filled discs go from radius down to 60% in steps of 2, so inner pixels blend several
         ' times: radius 10 draws discs of 10, 8 and 6.
         For r As Integer = radius To CInt(radius * 0.6) Step -2
@@ -915,7 +894,7 @@ Public Class Form1
                                                                              Dim aa As Integer = (ploc.X - p0.X) * 0.5
                                                                              FuzzCircles(CInt(ploc.X), CInt(ploc.Y), aa, cola)
                                                                          Case 5
-                                                                             Dim hh As Numerics.Vector3() = Arrows(p0, Numerics.Vector3.Normalize(Emit(nc).particles(f).Velocity) * (ploc.X - p0.X), cola)
+                                                                             Arrows(p0, Numerics.Vector3.Normalize(Emit(nc).particles(f).Velocity) * (ploc.X - p0.X), cola)
 
                                                                      End Select
                                                                  End If
@@ -1185,8 +1164,6 @@ Public Class Form1
             ' cam.Z 3,000 and depth 100,000 give 22.5 - 17.5 + 3 = 8, a circle of radius 4.
             Dim cent As Double = cam.Z * 0.0075 - (loc0.Z * 0.0175 * 0.01) + 3 ' controls the visible size of the draw point
             If cent < 0 Then cent = 0
-            Dim pointstart As Numerics.Vector3 = New Numerics.Vector3(loc0.X - cent, loc0.Y - cent, 0)
-
             FuzzCircles(CInt(loc0.X), CInt(loc0.Y), cent * 0.5, grav_col)
         Next n
         blendv = blo
@@ -1216,13 +1193,11 @@ Public Class Form1
         direc = Numerics.Vector3.Multiply(direc, scaler)
     End Sub
     Sub RandValue_Sphere2(ByRef direc As Numerics.Vector3, scaler As Integer)
-        Dim ctr As Numerics.Vector3 = Numerics.Vector3.Zero
-
         direc.X += Rng.Next(-5000, 5001)
         direc.Y += Rng.Next(-5000, 5001)
         direc.Z += Rng.Next(-5000, 5001)
         direc = Numerics.Vector3.Normalize(direc)
-        direc = Numerics.Vector3.Multiply((direc - ctr), scaler)
+        direc = Numerics.Vector3.Multiply(direc, scaler)
     End Sub
 #End Region
 
